@@ -7,7 +7,7 @@ Partial Public Class POUpdtPUR
     ''' then reset the form. Any failed step shows a message and stops without rolling back earlier
     ''' steps.
     ''' </summary>
-    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
         Dim rsTrav As DataTable
         Dim mVocDate As String
         Dim mvalid As Boolean

@@ -15,14 +15,14 @@ Partial Public Class POUpdtPUR
         Return Replace(mtext, "'", "''")
     End Function
 
-    Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRev.Click
         ' Both flags reset to Empty, which is 0, so every AddMode >= 1 check fails until editing
         ' starts again.
         CurRec = VariantType.Empty : AddMode = VariantType.Empty
         Call InitReco()
     End Sub
 
-    Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFind.Click
         TabControl1.SelectedTab = TabPage1
         Dim mrefno As String = ""
         mrefno = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", CInt(Val(brancode.Text)), "")
@@ -34,7 +34,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrev.Click
         TabControl1.SelectedTab = TabPage1
         Dim mtable As DataTable
         Dim mrefno As String = ""
@@ -62,7 +62,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNext.Click
         TabControl1.SelectedTab = TabPage1
         Dim mtable As DataTable
         Dim mrefno As String = ""
@@ -90,14 +90,14 @@ Partial Public Class POUpdtPUR
         If AddMode >= 1 Then Call RefrTotal()
     End Sub
 
-    Private Sub h_corrcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub h_corrcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles h_corrcode.Click
         If AddMode >= 1 Then
             corrcode.Text = HelpShow("acctcode", Me.Name, corrcode.Text, "acctcode", CInt(Val(brancode.Text)), "")
             corrcode.Focus()
         End If
     End Sub
 
-    Private Sub corrcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub corrcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles corrcode.KeyDown
         If AddMode >= 1 Then
             If e.KeyCode = Keys.F2 Then
                 corrcode.Text = HelpShow("acctcode", Me.Name, corrcode.Text, "acctcode", CInt(Val(brancode.Text)), "")
@@ -106,7 +106,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub corrcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub corrcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles corrcode.LostFocus
         Dim mtable As DataTable
         ' AddMode below 1 means browse mode. The account is only looked up while editing.
         If AddMode < 1 Then Exit Sub
@@ -133,7 +133,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Any failing assignment is skipped, so the remaining layout steps still run.
         On Error Resume Next
         TabControl1.Width = Panel2.Width - 5
@@ -147,7 +147,7 @@ Partial Public Class POUpdtPUR
         On Error GoTo 0
     End Sub
 
-    Private Sub BAdd1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BAdd1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BAdd1.Click
         On Error Resume Next
         With DataGridView1
             ' The first cell gets the next line number. For example, with 3 rows present the new
@@ -161,7 +161,7 @@ Partial Public Class POUpdtPUR
         DataGridView1.Focus()
     End Sub
 
-    Private Sub BDel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BDel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BDel1.Click
         On Error Resume Next
         ' The grid's uncommitted new row cannot be removed. With no current row, the error is
         ' skipped and totals are still refreshed.

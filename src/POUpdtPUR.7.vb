@@ -93,18 +93,18 @@ Partial Public Class POUpdtPUR
         On Error GoTo 0
     End Sub
 
-    Private Sub cartamnt_TextChanged_1(sender As Object, e As System.EventArgs)
+    Private Sub cartamnt_TextChanged_1(sender As Object, e As System.EventArgs) Handles cartamnt.TextChanged
         ' Totals are recalculated only while AddMode is at least 1, so values shown outside
         ' editing are not recomputed.
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub ExitToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
         Me.Close()
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
 
@@ -202,7 +202,7 @@ Partial Public Class POUpdtPUR
 
     End Sub
 
-    Private Sub cmdSwBranch_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdSwBranch_Click(sender As System.Object, e As System.EventArgs) Handles cmdSwBranch.Click
         ' Switching branch is refused while AddMode is above 0, so an unsaved entry is not reset.
         If AddMode > 0 Then Exit Sub
 
@@ -238,24 +238,24 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cmdext_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdext_Click(sender As System.Object, e As System.EventArgs) Handles cmdExt.Click
         Me.Close()
     End Sub
 
     Private Sub cmdprnt2_Click(sender As System.Object, e As System.EventArgs)
     End Sub
 
-    Private Sub invdiscp_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub invdiscp_TextChanged(sender As System.Object, e As System.EventArgs) Handles invdiscp.TextChanged
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub invdisca_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub invdisca_TextChanged(sender As System.Object, e As System.EventArgs) Handles invdisca.TextChanged
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub cmdPrintSLS_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdPrintSLS_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
         TabControl1.SelectedTab = TabPage1
 
         Me.Cursor = Cursors.AppStarting

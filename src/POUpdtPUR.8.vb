@@ -8,7 +8,7 @@ Imports System.Net.Mail
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-    Private Sub pickQuote_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub pickQuote_Click(sender As System.Object, e As System.EventArgs) Handles pickPONO.Click
         If AddMode >= 1 Then        ' Add Or Edit Mode
             Dim sDocNo As String, sRefDocType As String, tempTable As DataTable, qrTable As DataTable
             Dim iLocaCode As Integer, sLocaDesc As String
@@ -138,11 +138,11 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub DataGridView1_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 
-    Private Sub cmdCopy_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdCopy_Click(sender As System.Object, e As System.EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
         ' VariantType.Empty is 0, the browse state; a copy is only started from there.
         If AddMode = vbEmpty Then
@@ -155,14 +155,14 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub h_cartcode_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub h_cartcode_Click(sender As System.Object, e As System.EventArgs) Handles h_cartcode.Click
         ' The account picker only works while adding or editing.
         If AddMode < 1 Then Exit Sub        ' not in Add or Edit mode
         cartcode.Text = HelpShow("acctcode", Me.Name, cartcode.Text, "acctcode", brancode.Text, "")
         cartcode.Focus()
     End Sub
 
-    Private Sub cartcode_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cartcode_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles cartcode.KeyDown
         If AddMode < 1 Then Exit Sub
         ' F2 opens the same picker as the button.
         If (e.KeyCode = Keys.F2) Then
@@ -171,7 +171,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub cartcode_LostFocus(sender As System.Object, e As System.EventArgs)
+    Private Sub cartcode_LostFocus(sender As System.Object, e As System.EventArgs) Handles cartcode.LostFocus
         Dim tempTable As DataTable
         ' Cleared first so a blank or unmatched code never keeps the previous description.
         cartdesc.Text = ""

@@ -468,7 +468,7 @@ Partial Public Class POUpdtPUR
     End Function
 
 
-    Private Sub corrcode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub corrcode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles corrcode.TextChanged
 
     End Sub
 

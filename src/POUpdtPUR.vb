@@ -69,6 +69,49 @@ Partial Public Class POUpdtPUR
     Dim AlowDel As Boolean
     Dim AlowPrnt As Boolean
 
+#Region "Load"
+    Private Sub POUpdtPUR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim mtable As DataTable
+        vochtype.Text = "PUR"
+        brancode.Text = sBranCode
+        mtable = GetADBranches(brancode.Text)
+        cmdSwBranch.Text = Val(brancode.Text) & " - "
+        If mtable.Rows.Count > 0 Then
+            cmdSwBranch.Text = cmdSwBranch.Text & Trim(IIf(IsDBNull(mtable.Rows(0).Item("brandesc")), "", mtable.Rows(0).Item("brandesc")))
+        End If
+        mCurrDate = Today
+
+        mQuery = "Select * from aduserrights where userid=@p0 and formname=@p1"
+        mtable = getdata(dsnCompType, dsnCompStr, mQuery, sUserId, Me.Name)
+        If mtable.Rows.Count > 0 Then
+            AlowAdd = mtable.Rows(0).Item("alowadd") >= 1
+            AlowEdt = mtable.Rows(0).Item("alowedt") >= 1
+            AlowDel = mtable.Rows(0).Item("alowdel") >= 1
+            AlowPrnt = mtable.Rows(0).Item("alowprnt") >= 1
+        End If
+
+        pickPONO.Visible = True
+        txtpono.Visible = True
+        porno.Visible = True
+        InitReco()
+    End Sub
+#End Region
+
+#Region "InitReco"
+    Private Sub InitReco()
+        If AddMode = VariantType.Empty Then
+            mQuery = "Select vochno from glmast" & sYearTag & " where vochtype=@p0 and vochno=@p1 and brancode=@p2"
+            If getdata(dsnCompType, dsnCompStr, mQuery, vochtype.Text, vochno.Text, Val(brancode.Text)).Rows.Count >= 1 Then
+                CurRec = 1
+            Else
+                CurRec = VariantType.Empty
+            End If
+        End If
+        RefrForm()
+        ActiForm()
+    End Sub
+#End Region
+
 #Region "RefrForm"
     Private Sub RefrForm()
         Dim mRefr As DataTable
@@ -319,7 +362,7 @@ Partial Public Class POUpdtPUR
 #End Region
 
 #Region "ADD"
-    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
         TabControl1.SelectedTab = TabPage1
         If AddMode = VariantType.Empty Then
             AddMode = VariantType.Null
@@ -331,7 +374,7 @@ Partial Public Class POUpdtPUR
 #End Region
 
 #Region "Edit"
-    Private Sub cmdEdt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdEdt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEdt.Click
         Me.TabControl1.SelectedTab = Me.TabPage1
         If AddMode = VariantType.Empty Then
             AddMode = VariantType.Null
@@ -341,7 +384,7 @@ Partial Public Class POUpdtPUR
 #End Region
 
 #Region "Cancel"
-    Private Sub cmdDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDel.Click
         TabControl1.SelectedTab = TabPage1
         Dim mConf As Object
         Dim mPurgDate As Date
