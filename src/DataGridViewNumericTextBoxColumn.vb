@@ -14,31 +14,36 @@ Public Class DataGridViewNumericTextBoxColumn
 
 End Class
 
+''' <summary>
+''' The grid's one editing text box serves all its text cells: while it edits this cell, it takes
+''' only the keys of a number.
+''' </summary>
 Public Class DataGridViewNumericTextBoxCell
     Inherits DataGridViewTextBoxCell
 
-    Public Overrides ReadOnly Property EditType As Type
-        Get
-            Return GetType(DataGridViewNumericTextBoxEditingControl)
-        End Get
-    End Property
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf NumericKeyPress
+        AddHandler DataGridView.EditingControl.KeyPress, AddressOf NumericKeyPress
+    End Sub
 
-End Class
+    Public Overrides Sub DetachEditingControl()
+        If DataGridView IsNot Nothing AndAlso DataGridView.EditingControl IsNot Nothing Then
+            RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf NumericKeyPress
+        End If
+        MyBase.DetachEditingControl()
+    End Sub
 
-Public Class DataGridViewNumericTextBoxEditingControl
-    Inherits DataGridViewTextBoxEditingControl
-
-    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-        Dim mColumn As DataGridViewNumericTextBoxColumn = EditingControlDataGridView.Columns(EditingControlDataGridView.CurrentCell.ColumnIndex)
+    Private Sub NumericKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        Dim mEdit As TextBox = sender
         ' The text left and right of the selection, which the typed character replaces.
-        Dim mRest As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
+        Dim mRest As String = mEdit.Text.Remove(mEdit.SelectionStart, mEdit.SelectionLength)
         If Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar) Then
-        ElseIf e.KeyChar = "-" And Me.SelectionStart = 0 And Not mRest.Contains("-") Then
-        ElseIf e.KeyChar = "." And mColumn.AllowDecimal And Not mRest.Contains(".") Then
+        ElseIf e.KeyChar = "-" And mEdit.SelectionStart = 0 And Not mRest.Contains("-") Then
+        ElseIf e.KeyChar = "." And CType(OwningColumn, DataGridViewNumericTextBoxColumn).AllowDecimal And Not mRest.Contains(".") Then
         Else
             e.Handled = True
         End If
-        MyBase.OnKeyPress(e)
     End Sub
 
 End Class

@@ -568,7 +568,7 @@ Partial Public Class POUpdtPUR
                 ' A negative quantity leaves the sub before the row recalculation and before
                 ' RefrTotal, so the row and the totals keep their earlier figures.
                 If Val(DataGridView1.CurrentRow.Cells("qty").Value) < 0 Then
-                    mErrMessage = "Negative Quantity is not allowed!"
+                    txtMessage.Text = "Negative Quantity is not allowed!"
                     .CurrentCell.Selected = True
                     Beep()
                     Exit Sub
@@ -614,12 +614,13 @@ Partial Public Class POUpdtPUR
                             mQty = 0
                             mQtyc = 0
                             mQtyp = mAnyQty
-                        ' BOX divides by packsize, so mQtyc is whole boxes and mQtyp keeps only
-                        ' the fractional part of a box, not a count of pieces.
+                        ' BOX divides by packsize, so mQtyc is whole boxes and mQtyp the pieces
+                        ' left over: 30 in boxes of 12 gives 2 boxes and 6 pieces.
                         Case "BOX"
                             mQty = 0
                             mQtyc = Math.Round(calcDiv(mAnyQty, mPackSize), 3)
                             mQtyp = mQtyc - Int(mQtyc)
+                            mQtyp = Math.Round(mQtyp * mPackSize, 3)
                             mQtyc = Int(mQtyc)
                     End Select
 
@@ -730,7 +731,7 @@ Partial Public Class POUpdtPUR
                 ' A negative rate leaves the sub before the row recalculation and before
                 ' RefrTotal.
                 If Val(DataGridView1.CurrentRow.Cells("rate").Value) < 0 Then
-                    mErrMessage = "Negative Rate is not allowed!"
+                    txtMessage.Text = "Negative Rate is not allowed!"
                     .CurrentCell.Selected = True
                     Beep()
                     Exit Sub

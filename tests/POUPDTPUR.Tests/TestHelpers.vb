@@ -76,7 +76,7 @@ Friend Module TestHelpers
 
     Public ReadOnly Ok As Action(Of Form) = Press("OK")
     Public ReadOnly Yes As Action(Of Form) = Press("Yes")
-    Public ReadOnly Cancel As Action(Of Form) = Press("Cancel")
+    Public ReadOnly Cancel As Action(Of Form) = Sub(mForm) CType(mForm, ADHelp).cmdCancel.PerformClick()
 
     ' Calls one of the form's own members that a test cannot reach otherwise (events it raises).
     Public Function CallPrivate(ByVal mObj As Object, ByVal mName As String, ByVal ParamArray mArgs() As Object) As Object
