@@ -31,3 +31,6 @@ insert into ictran (brancode, vochtype, vochno, tranno, vochdate, locacode, item
   rate, amount, discpct, discamnt, staxpct, staxamnt, netamnt, invdiscp, invdisca, batchid, stcktran, drcrsign, iscancel) values
   (1, 'POR', '000001', 1, curdate(), 2, 101, 'Floor Tile', 'SQM', 10, 6, 9, 25, 250, 0, 0, 17, 42.5, 292.5, 0, 0, '', 0, 0, 0),
   (1, 'POR', '000001', 2, curdate(), 2, 102, 'Screws', 'PCS', 50, 0, 50, 2, 100, 10, 10, 0, 0, 90, 0, 0, '', 0, 0, 0);
+-- Ledger lines of purchase 000002.
+insert into gltran (brancode, vochtype, vochno, tranno, vochdate, acctcode, dramount, cramount, iscancel) values
+  (1, 'PUR', '000002', 1, curdate(), 'PURCHASE', 200, 0, 0), (1, 'PUR', '000002', 2, curdate(), 'S001', 0, 200, 0);
