@@ -2,25 +2,6 @@ Public Class SaveTests
 
     Private Const mPur As String = "vochtype='PUR' and brancode=1 and vochno="
 
-    ' A new voucher: party S001, cartage C001 8, invoice discount 5%, two lines.
-    Private Function EnterVoucher() As POUpdtPUR
-        Dim f = OpenForm()
-        f.cmdNew.PerformClick()
-        f.corrcode.Text = "S001"
-        f.cartcode.Text = "C001"
-        f.cartamnt.Text = "8"
-        f.BAdd1.PerformClick()
-        TypeCell(f, 0, "locacode", "1")
-        TypeCell(f, 0, "itemcode", "102")
-        TypeCell(f, 0, "qty", "300")
-        TypeCell(f, 0, "discpct", "10")
-        f.BAdd1.PerformClick()
-        TypeCell(f, 1, "itemcode", "101")
-        TypeCell(f, 1, "qty", "25")
-        f.invdiscp.Text = "5"
-        Return f
-    End Function
-
     <Fact>
     Public Sub SaveWritesHeaderLinesAndBalancedLedgerLines()
         Using f = EnterVoucher()
