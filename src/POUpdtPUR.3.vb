@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-    Dim mlocacode_defa As Double
+    Dim mlocacode_defa As String
     Dim mlocadesc_defa As String
 
     Friend WithEvents Panel2 As System.Windows.Forms.Panel

@@ -97,16 +97,6 @@ Partial Public Class POUpdtPUR
     End Sub
 #End Region
 
-#Region "CellBeginEdit"
-    ' Mono parses typed text with the converter of the value a cell holds, not of its column's
-    ' ValueType: a text cell holding a number (the store code Add-Row puts) is given its text first.
-    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
-        With DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex)
-            If .OwningColumn.ValueType Is GetType(System.String) And TypeOf .Value Is Double Then .Value = CStr(.Value)
-        End With
-    End Sub
-#End Region
-
 #Region "InitReco"
     Private Sub InitReco()
         If AddMode = VariantType.Empty Then

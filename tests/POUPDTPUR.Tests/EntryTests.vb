@@ -48,6 +48,10 @@ Public Class EntryTests
             f.BAdd1.PerformClick()
             Assert.Equal({2.0, 2.0}, {Val(Cell(f, 1, "tranno")), Val(Cell(f, 1, "locacode"))})
             Assert.Equal("Back Store", Cell(f, 1, "locadesc"))
+            ' A click on the new row's store cell checks the code it holds.
+            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(1).Cells("locacode")
+            CallPrivate(f.DataGridView1, "OnCellClick", New DataGridViewCellEventArgs(1, 1))
+            Assert.Equal("Back Store", Cell(f, 1, "locadesc"))
             f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells("itemcode")
             f.BDel1.PerformClick()
             Assert.Equal(1, f.DataGridView1.Rows.Count)
