@@ -71,4 +71,14 @@ Public Class StartBrowseTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CloseAndBothExitsCloseTheForm()
+        For i As Integer = 0 To 2
+            Dim mForm = OpenForm()
+            Dim mItems() As ToolStripItem = {mForm.cmdExt, mForm.ExitToolStripMenuItem, mForm.ExitToolStripMenuItem2}
+            mItems(i).PerformClick()
+            Assert.True(mForm.IsDisposed)
+        Next
+    End Sub
+
 End Class
