@@ -180,9 +180,9 @@ Partial Public Class POUpdtPUR
             tempTable = getdata(dsnCompType, dsnCompStr, mQuery)
             If tempTable.Rows.Count >= 1 Then
                 cartdesc.Text = IIf(IsDBNull(tempTable.Rows(0).Item("acctdesc")) = True, "", tempTable.Rows(0).Item("acctdesc"))            ' description                
+            ElseIf Len(Trim(cartcode.Text)) <> 0 And AddMode >= 1 Then
+                MsgBox("Invalid Code, Please re-enter correct one!") : cartcode.Focus() : Exit Sub
             End If
-        ElseIf Len(Trim(cartcode.Text)) <> 0 And AddMode >= 1 Then
-            MsgBox("Invalid Code, Please re-enter correct one!") : cartcode.Focus() : Exit Sub
         End If
     End Sub
 

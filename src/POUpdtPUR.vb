@@ -102,7 +102,7 @@ Partial Public Class POUpdtPUR
         If AddMode = VariantType.Empty Then
             mQuery = "Select vochno from glmast" & sYearTag & " where vochtype=@p0 and vochno=@p1 and brancode=@p2"
             If getdata(dsnCompType, dsnCompStr, mQuery, vochtype.Text, vochno.Text, Val(brancode.Text)).Rows.Count >= 1 Then
-                CurRec = 1
+                CurRec = VariantType.Null
             Else
                 CurRec = VariantType.Empty
             End If

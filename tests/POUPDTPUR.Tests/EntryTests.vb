@@ -11,7 +11,7 @@ Public Class EntryTests
     End Function
 
     <Fact>
-    Public Sub PartyCodeTypedFillsTheHeaderOrIsRefused()
+    Public Sub PartyCodeTypedFillsTheHeaderAndUnknownCodesAreRefused()
         Using f = OpenForm()
             f.cmdNew.PerformClick()
             f.corrcode.Text = "S001"
@@ -22,6 +22,9 @@ Public Class EntryTests
             Assert.Equal({"Invalid Code, Please re-enter correct one!"}, mTexts)
             Assert.Equal("", f.prtyname.Text)
             f.corrcode.Text = ""    ' else closing the form asks again
+            f.cartcode.Text = "NOPE"
+            Assert.Equal({"Invalid Code, Please re-enter correct one!"}, WithDialogs(Sub() CallPrivate(f.cartcode, "OnLostFocus", EventArgs.Empty), Ok))
+            f.cartcode.Text = ""
         End Using
     End Sub
 
