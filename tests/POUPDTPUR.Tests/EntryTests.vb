@@ -209,11 +209,7 @@ Public Class EntryTests
             WithDialogs(Sub() f.cmdSwBranch.PerformClick(), Pick("2"))
             Assert.Equal({"2", "2 - Branch Two", ""}, {f.brancode.Text, f.cmdSwBranch.Text, f.corrcode.Text})
             Dim mList As New List(Of String)
-            WithDialogs(Sub() f.cmdFind.PerformClick(),
-                        Sub(mForm)
-                            mList.AddRange(CType(mForm, ADHelp).DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
-                            Pick("000001")(mForm)
-                        End Sub)
+            WithDialogs(Sub() f.cmdFind.PerformClick(), PickListed("000001", mList))
             Assert.Equal({"000001"}, mList)
             Assert.Equal("S002", f.corrcode.Text)
         End Using

@@ -86,11 +86,7 @@ Public Class SaveTests
         Using f = OpenForm()
             f.cmdNew.PerformClick()
             Dim mList As New List(Of String)
-            Dim mTexts = WithDialogs(Sub() f.pickPONO.PerformClick(),
-                                     Sub(mForm)
-                                         mList.AddRange(CType(mForm, ADHelp).DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
-                                         Pick("000001")(mForm)
-                                     End Sub, Yes)
+            Dim mTexts = WithDialogs(Sub() f.pickPONO.PerformClick(), PickListed("000001", mList), Yes)
             Assert.Equal({"Help", "Pick Document ?"}, mTexts)
             Assert.Equal({"000001"}, mList)     ' the cancelled order is not offered
             Assert.Equal({"000001", "S001", "Supplier One", "50", "20"}, {f.porno.Text, f.corrcode.Text, f.prtyname.Text, CStr(Val(f.cartamnt.Text)), CStr(Val(f.invdisca.Text))})

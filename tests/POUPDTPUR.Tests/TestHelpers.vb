@@ -93,6 +93,14 @@ Friend Module TestHelpers
                End Sub
     End Function
 
+    ' Pick, after noting the keys the lookup offered in mList.
+    Public Function PickListed(ByVal mKey As String, ByVal mList As List(Of String)) As Action(Of Form)
+        Return Sub(mForm)
+                   mList.AddRange(CType(mForm, ADHelp).DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                   Pick(mKey)(mForm)
+               End Sub
+    End Function
+
     Public ReadOnly Ok As Action(Of Form) = Press("OK")
     Public ReadOnly Yes As Action(Of Form) = Press("Yes")
     Public ReadOnly Cancel As Action(Of Form) = Sub(mForm) CType(mForm, ADHelp).cmdCancel.PerformClick()
