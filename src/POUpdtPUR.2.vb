@@ -133,6 +133,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "invdiscp=" & Val(invdiscp.Text) & ","
             mQuery = mQuery & "remarks='" & Trim(Replace(remarks.Text, "'", "")) & "',"
             mQuery = mQuery & "vatno='" & Trim(Replace(vatno.Text, "'", "")) & "',"
+            mQuery = mQuery & "refno=@p0,"
             ' Every header saved here is written with vochseqno 21.
             mQuery = mQuery & "vochseqno=21,"
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
@@ -140,7 +141,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "updtuser='" & Replace(sUserId, "'", "''") & "',"
             mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
             mQuery = mQuery & "where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
-            mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
+            mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(refno.Text))
             If Len(Trim(mErrMessage)) > 0 Then
                 MsgBox(mErrMessage)
                 Exit Sub

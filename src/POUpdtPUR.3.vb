@@ -16,9 +16,9 @@ Partial Public Class POUpdtPUR
     End Function
 
     Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRev.Click
-        ' Both flags reset to Empty, which is 0, so every AddMode >= 1 check fails until editing
-        ' starts again.
-        CurRec = VariantType.Empty : AddMode = VariantType.Empty
+        ' Both flags and the error count of a refused Save reset to Empty, which is 0, so every
+        ' AddMode >= 1 check fails until editing starts again and Cancel works again.
+        CurRec = VariantType.Empty : AddMode = VariantType.Empty : misErrors = VariantType.Empty
         Call InitReco()
     End Sub
 

@@ -68,6 +68,35 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub CancelWorksAfterARefusedSaveAndUndo()
+        Using f = OpenForm()
+            f.cmdNew.PerformClick()
+            WithDialogs(Sub() f.cmdSav.PerformClick(), Ok)
+            f.cmdRev.PerformClick()
+            f.vochno.Text = "000001"
+            f.cmdNext.PerformClick()
+            Assert.Equal({"Are You Sure, Cancel this document ?", "Document Cancelled Seccessfully!"}, WithDialogs(Sub() f.cmdDel.PerformClick(), Yes, Ok))
+            Assert.Equal("1|0", Scalar("select concat_ws('|',iscancel,(select count(*) from gltran where " & mPur & "'000002')) from glmast where " & mPur & "'000002'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheReferenceIsSavedAndShownAgain()
+        Using f = EnterVoucher()
+            f.refno.Text = "BILL-55"
+            WithDialogs(Sub() f.cmdSav.PerformClick())
+            f.cmdNew.PerformClick()
+            f.cmdRev.PerformClick()
+            WithDialogs(Sub() f.cmdFind.PerformClick(), Pick("000004"))
+            Assert.Equal("BILL-55", f.refno.Text)
+            f.cmdEdt.PerformClick()
+            f.refno.Text = "BILL-56"
+            WithDialogs(Sub() f.cmdSav.PerformClick())
+            Assert.Equal("BILL-56", Scalar("select refno from glmast where " & mPur & "'000004'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CopySavesTheShownVoucherUnderTheNextNumber()
         Using f = OpenForm()
             f.vochno.Text = "000001"
