@@ -76,7 +76,8 @@ Public Class SaveTests
             f.vochno.Text = "000001"
             f.cmdNext.PerformClick()
             Assert.Equal({"Are You Sure, Cancel this document ?", "Document Cancelled Seccessfully!"}, WithDialogs(Sub() f.cmdDel.PerformClick(), Yes, Ok))
-            Assert.Equal("1|0", Scalar("select concat_ws('|',iscancel,(select count(*) from gltran where " & mPur & "'000002')) from glmast where " & mPur & "'000002'"))
+            Assert.Equal(1, Scalar("select iscancel from glmast where " & mPur & "'000002'"))
+            Assert.Equal(0L, Scalar("select count(*) from gltran where " & mPur & "'000002'"))
         End Using
     End Sub
 
