@@ -94,13 +94,13 @@ Partial Public Class POUpdtPUR
 
         ' The header row is inserted only when no row with this branch, type and number exists.
         ' The update that follows fills the remaining columns in both cases.
-        If DBFunctions.check_tranexist(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "glmast", mQuery) Then
+        If DBFunctions.check_tranexist(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, "glmast" & sYearTag, mQuery) Then
         Else
-            mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+            mQuery = "Insert Into glmast" & sYearTag & "(brancode,vochtype,vochno,"
             mQuery = mQuery & "iscancel,cancuser,cancdttm,entruser,entrdttm) "
             mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & Replace(vochtype.Text, "'", "''") & "',"
             mQuery = mQuery & "'" & Replace(Trim(vochno.Text), "'", "''") & "',"
-            mQuery = mQuery & "0,'','','" & Replace(sUserId, "'", "''") & "','" & Format(Now, "yyyyMMdd hh:mm") & "'"
+            mQuery = mQuery & "0,'','','" & Replace(sUserId, "'", "''") & "','" & Format(Now, "yyyyMMdd HH:mm") & "'"
             mQuery = mQuery & ")"
             mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) <= 0 Then
@@ -139,7 +139,7 @@ Partial Public Class POUpdtPUR
             mQuery = mQuery & "salesamnt=" & Val(nnetamnt.Text) & ","
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
             mQuery = mQuery & "updtuser='" & Replace(sUserId, "'", "''") & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
             mQuery = mQuery & "where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
             mErrMessage = DBFunctions.exec_sql(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mQuery, Trim(refno.Text))
             If Len(Trim(mErrMessage)) > 0 Then

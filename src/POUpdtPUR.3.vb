@@ -110,8 +110,9 @@ Partial Public Class POUpdtPUR
         Dim mtable As DataTable
         ' AddMode below 1 means browse mode. The account is only looked up while editing.
         If AddMode < 1 Then Exit Sub
-        ' The name is cleared first, so a code with no matching account leaves it blank.
-        prtyname.Text = ""
+        ' Name, address, phone and VAT no. are cleared first, so a code with no matching account
+        ' leaves them blank.
+        prtyname.Text = "" : address.Text = "" : telno.Text = "" : vatno.Text = ""
         If Len(Trim(corrcode.Text)) <> 0 Then
             mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & SqlQuote(corrcode.Text) & "' "
             mtable = getdata(dsnCompType, dsnCompStr, mQuery)

@@ -456,7 +456,7 @@ Partial Public Class POUpdtPUR
         SetupGridView1()
 
         mQuery = "select a.*,b.locadesc,c.itemdesc,c.refitemcode,c.pkngunit "
-        mQuery = mQuery & "from ((ictran a "
+        mQuery = mQuery & "from ((ictran" & sYearTag & " a "
         ' Both joins are left joins, so a line whose store or item is missing from icloca or
         ' icitems still loads, with its store name or description null and so shown as a space.
         mQuery = mQuery & "left join icloca b on b.brancode=a.brancode and b.locacode=a.locacode) "

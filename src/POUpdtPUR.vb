@@ -199,16 +199,16 @@ Partial Public Class POUpdtPUR
                 End If
             End If
         End If
-        mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Me.corrcode.Text & "' "
-        mRefr = getdata(dsnCompType, dsnCompStr, mQuery)
+        mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode=@p0"
+        mRefr = getdata(dsnCompType, dsnCompStr, mQuery, Me.corrcode.Text)
         If mRefr.Rows.Count >= 1 Then
             Me.prtyname.Text = IIf(IsDBNull(mRefr.Rows(0).Item("acctdesc")), "", mRefr.Rows(0).Item("acctdesc"))
             Me.address.Text = IIf(IsDBNull(mRefr.Rows(0).Item("address")), "", mRefr.Rows(0).Item("address"))
             Me.telno.Text = IIf(IsDBNull(mRefr.Rows(0).Item("telno")), "", mRefr.Rows(0).Item("telno"))
         End If
 
-        mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode='" & Me.cartcode.Text & "' "
-        mRefr1 = getdata(dsnCompType, dsnCompStr, mQuery)
+        mQuery = "Select * from glaccts" & sYearTag & " where brancode=" & Val(brancode.Text) & " and acctcode=@p0"
+        mRefr1 = getdata(dsnCompType, dsnCompStr, mQuery, Me.cartcode.Text)
         If mRefr1.Rows.Count >= 1 Then
             Me.cartdesc.Text = IIf(IsDBNull(mRefr1.Rows(0).Item("acctdesc")), "", mRefr1.Rows(0).Item("acctdesc"))
         End If
@@ -410,11 +410,11 @@ Partial Public Class POUpdtPUR
                     mQuery = "Update glmast" & sYearTag & " set "
                     mQuery = mQuery & "iscancel=1,"
                     mQuery += "cancuser='" & sUserId & "',"
-                    mQuery += "cancdttm='" & Format(Now, "yyyy/MM/dd hh:mm") & "' "
+                    mQuery += "cancdttm='" & Format(Now, "yyyy/MM/dd HH:mm") & "' "
                     mQuery = mQuery & "Where vochtype='" & vochtype.Text & "' and vochno='" & vochno.Text & "' and brancode=" & Val(brancode.Text) & " "
                     mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                 End If
-                RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
+                If Len(Trim(mErrMessage)) <= 0 Then RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
 
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors = misErrors + 1

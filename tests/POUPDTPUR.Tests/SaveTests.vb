@@ -98,6 +98,51 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub CodesWithAQuoteShowTheirAccountsAfterSave()
+        Using f = EnterVoucher()
+            exec_sql(dsnCompType, dsnCompStr, "insert into glaccts values (1, 'O''N1', 'Quote Supplier', '', '', '', ''), (1, 'C''1', 'Quote Cartage', '', '', '', '')")
+            f.corrcode.Text = "O'N1"
+            f.cartcode.Text = "C'1"
+            Assert.Empty(WithDialogs(Sub() f.cmdSav.PerformClick()))
+            Assert.Equal("Quote Cartage", f.cartdesc.Text)
+            exec_sql(dsnCompType, dsnCompStr, "update glaccts set acctdesc='Quote Supplier Ltd' where acctcode='O''N1'")
+            WithDialogs(Sub() f.cmdFind.PerformClick(), Pick("000004"))
+            Assert.Equal("Quote Supplier Ltd", f.prtyname.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AYearTagSavesAndShowsTheVoucherInThatYearsTables()
+        Using f = EnterVoucher()
+            For Each mTable In {"glmast", "ictran", "gltran", "glaccts", "icitems", "icloca"}
+                exec_sql(dsnCompType, dsnCompStr, "create table " & mTable & "2025 like " & mTable & "; insert into " & mTable & "2025 select * from " & mTable)
+            Next
+            sYearTag = "2025"
+            Try
+                Assert.Empty(WithDialogs(Sub() f.cmdSav.PerformClick()))
+                Assert.Equal("000004", f.vochno.Text)
+                Assert.Equal("S001|1221.2500", Scalar("select concat_ws('|',corrcode,salesamnt) from glmast2025 where " & mPur & "'000004'"))
+                Assert.Equal(0L, Scalar("select count(*) from glmast where " & mPur & "'000004'"))
+                Assert.Equal(2, f.DataGridView1.Rows.Count)
+            Finally
+                sYearTag = ""
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFailedCancelKeepsTheLedgerLines()
+        Using f = OpenForm()
+            f.vochno.Text = "000001"
+            f.cmdNext.PerformClick()
+            exec_sql(dsnCompType, dsnCompStr, "alter table glmast drop column cancdttm")
+            Dim mTexts = WithDialogs(Sub() f.cmdDel.PerformClick(), Yes, Ok)
+            Assert.StartsWith("Cancellation Failed", mTexts(1))
+            Assert.Equal(2L, Scalar("select count(*) from gltran where " & mPur & "'000002'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CopySavesTheShownVoucherUnderTheNextNumber()
         Using f = OpenForm()
             f.vochno.Text = "000001"
