@@ -186,7 +186,7 @@ Partial Public Class POUpdtPUR
                     End If
                     ' A PUR line with no batchid gets one built as
                     ' itemcode_branch_location_timestamp_typeno_tranno. Example: item 105, branch
-                    ' 2, location 1, PUR 45, tranno 0 gives "105_2_1_<yyyyMMddhhmmss>_PUR450_0"...
+                    ' 2, location 1, PUR 45, tranno 0 gives "105_2_1_<yyyyMMddHHmmss>_PUR450_0"...
                     ' that is "105_2_1_<stamp>_PUR45_0". Other voucher types keep an empty
                     ' batchid.
                     If Len(Trim(mCode)) <= 0 Then
@@ -203,7 +203,7 @@ Partial Public Class POUpdtPUR
                         Else
                             mCode = mCode & "" & Trim(DataGridView1.Rows(mrow).Cells("locacode").Value) & "_"
                         End If
-                        mCode = mCode & "" & Format(Now(), "yyyyMMddhhmmss") & "_" & Trim(vochtype.Text) & "" & Trim(vochno.Text) & "_" & Trim(Str(mtranno))
+                        mCode = mCode & "" & Format(Now(), "yyyyMMddHHmmss") & "_" & Trim(vochtype.Text) & "" & Trim(vochno.Text) & "_" & Trim(Str(mtranno))
                     End If
                 End If
 
