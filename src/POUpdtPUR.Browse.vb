@@ -134,7 +134,7 @@ Partial Public Class POUpdtPUR
         End If
     End Sub
 
-    Private Sub OEUpdtSLS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub POUpdtPUR_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Any failing assignment is skipped, so the remaining layout steps still run.
         On Error Resume Next
         TabControl1.Width = Panel2.Width - 5

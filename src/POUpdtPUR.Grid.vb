@@ -12,8 +12,8 @@ Partial Public Class POUpdtPUR
     ''' </summary>
     Private Sub SetupGridView1()
 
-        Dim x As New DataGridViewTextBoxColumn
-        With x
+        Dim tranno As New DataGridViewTextBoxColumn
+        With tranno
             .HeaderText = "#."
             ' Column names are used later for lookups such as Columns("itemcode"). Renaming a
             ' column breaks those lookups.
@@ -42,8 +42,8 @@ Partial Public Class POUpdtPUR
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         End With
 
-        Dim _locacode = New DataGridViewButtonColumn
-        With _locacode
+        Dim h_locacode = New DataGridViewButtonColumn
+        With h_locacode
             .HeaderText = ">"
             .Name = "h_locacode"
             .DataPropertyName = "_locacode"
@@ -395,9 +395,9 @@ Partial Public Class POUpdtPUR
             ' Clearing first matters because PopulateDataGridView calls this on every load.
             ' Without it, each reload would append a second set of 23 columns.
             .Columns.Clear()
-            .Columns.Add(x)
+            .Columns.Add(tranno)
             .Columns.Add(locacode)
-            .Columns.Add(_locacode)
+            .Columns.Add(h_locacode)
             .Columns.Add(locadesc)
             .Columns.Add(itemcode)
             .Columns.Add(h_itemcode)

@@ -31,8 +31,8 @@ Partial Public Class POUpdtPUR
                     ' Reset before the dialog, so that a date picked earlier is not written when
                     ' this dialog is closed without a pick.
                     SelectPickDate = False
-                    Dim JVPickDate As New ADPickDate
-                    With JVPickDate
+                    Dim mPickDate As New ADPickDate
+                    With mPickDate
                         .ShowDialog()
                     End With
 
@@ -76,20 +76,20 @@ Partial Public Class POUpdtPUR
                 ' Val turns the cell into a number. Text that is not numeric becomes 0 and matches
                 ' no location.
                 mQuery = mQuery & "and locacode=" & Val(DataGridView1.CurrentRow.Cells("locacode").Value) & " "
-                Dim cmb As DataTable
-                cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                Dim mtable As DataTable
+                mtable = getdata(dsnCompType, dsnCompStr, mQuery)
                 txtMessage.Text = " "
 
                 ' A blank code gives no message. Only a non-blank code that matches nothing is
                 ' flagged.
-                If cmb.Rows.Count <= 0 Then
+                If mtable.Rows.Count <= 0 Then
                     If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 Then
                         txtMessage.Text = "Invalid Code, please enter a valid one!"
                         .CurrentCell.Selected = True
                         Beep()
                     End If
                 Else
-                    If IsDBNull(cmb.Rows(0).Item("locacode")) Then
+                    If IsDBNull(mtable.Rows(0).Item("locacode")) Then
                         ' The last grid row is exempt from this message.
                         If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                             txtMessage.Text = "Invalid Code, please enter a valid one!"
@@ -97,7 +97,7 @@ Partial Public Class POUpdtPUR
                             Beep()
                         End If
                     Else
-                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(cmb.Rows(0).Item("locadesc")), "", cmb.Rows(0).Item("locadesc"))
+                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(mtable.Rows(0).Item("locadesc")), "", mtable.Rows(0).Item("locadesc"))
                     End If
                 End If
                 ' Reads column index 1 by position, while the other cells are read by name.
@@ -116,24 +116,24 @@ Partial Public Class POUpdtPUR
                 mQuery = mQuery & "where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " "
                 mQuery = mQuery & "and (inactive is null or inactive<=0) "
                 mQuery = mQuery & "and locacode=" & Val(DataGridView1.CurrentRow.Cells("locacode").Value) & " "
-                Dim cmb As DataTable
-                cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                Dim mtable As DataTable
+                mtable = getdata(dsnCompType, dsnCompStr, mQuery)
                 txtMessage.Text = " "
-                If cmb.Rows.Count <= 0 Then
+                If mtable.Rows.Count <= 0 Then
                     If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 Then
                         txtMessage.Text = "Invalid Code, please enter a valid one!"
                         .CurrentCell.Selected = True
                         Beep()
                     End If
                 Else
-                    If IsDBNull(cmb.Rows(0).Item("locacode")) Then
+                    If IsDBNull(mtable.Rows(0).Item("locacode")) Then
                         If Len(Trim(DataGridView1.CurrentRow.Cells("locacode").Value)) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                             txtMessage.Text = "Invalid Code, please enter a valid one!"
                             .CurrentCell.Selected = True
                             Beep()
                         End If
                     Else
-                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(cmb.Rows(0).Item("locadesc")), "", cmb.Rows(0).Item("locadesc"))
+                        DataGridView1.CurrentRow.Cells("locadesc").Value = IIf(IsDBNull(mtable.Rows(0).Item("locadesc")), "", mtable.Rows(0).Item("locadesc"))
                     End If
                 End If
 
@@ -157,15 +157,15 @@ Partial Public Class POUpdtPUR
                     mQuery = mQuery & "and (a.inactive is null or a.inactive<=0) "
                     mQuery = mQuery & "and a.itemcode=" & Val(DataGridView1.CurrentRow.Cells("itemcode").Value) & " "
 
-                    Dim cmb As DataTable
-                    cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                    Dim mtable As DataTable
+                    mtable = getdata(dsnCompType, dsnCompStr, mQuery)
                     txtMessage.Text = " "
                     ' Description and reference code are cleared first, so an unknown code leaves
                     ' them blank instead of showing the previous item's.
                     DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
                     DataGridView1.CurrentRow.Cells("refitemcode").Value = ""
 
-                    If cmb.Rows.Count <= 0 Then
+                    If mtable.Rows.Count <= 0 Then
                         ' Code 0 or non-numeric text gives no message, because Val of it is not
                         ' above 0.
                         If Val(DataGridView1.CurrentRow.Cells("itemcode").Value) > 0 Then
@@ -174,7 +174,7 @@ Partial Public Class POUpdtPUR
                             Beep()
                         End If
                     Else
-                        If IsDBNull(cmb.Rows(0).Item("itemcode")) Then
+                        If IsDBNull(mtable.Rows(0).Item("itemcode")) Then
                             If Val(DataGridView1.CurrentRow.Cells("itemcode").Value) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                                 txtMessage.Text = "Invalid Code, please enter a valid one!"
                                 .CurrentCell.Selected = True
@@ -182,30 +182,30 @@ Partial Public Class POUpdtPUR
                             End If
                         Else
                             DataGridView1.CurrentRow.Cells("refitemcode").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("refitemcode")) Then
+                            If IsDBNull(mtable.Rows(0).Item("refitemcode")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("refitemcode").Value = Trim(cmb.Rows(0).Item("refitemcode"))
+                                DataGridView1.CurrentRow.Cells("refitemcode").Value = Trim(mtable.Rows(0).Item("refitemcode"))
                             End If
 
                             DataGridView1.CurrentRow.Cells("itemdesc").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemdesc")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemdesc")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(cmb.Rows(0).Item("itemdesc"))
+                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(mtable.Rows(0).Item("itemdesc"))
                             End If
                             ' Null pkngunit, packsize or wtpunit leave the previous values in
                             ' place. The quantity conversion then uses those carried-over figures.
-                            If IsDBNull(cmb.Rows(0).Item("pkngunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("pkngunit")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(cmb.Rows(0).Item("pkngunit"))
-                                pkngunit.Text = Trim(cmb.Rows(0).Item("pkngunit"))
+                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(mtable.Rows(0).Item("pkngunit"))
+                                pkngunit.Text = Trim(mtable.Rows(0).Item("pkngunit"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("packsize")) Then
+                            If IsDBNull(mtable.Rows(0).Item("packsize")) Then
                             Else
-                                packsize.Text = Val(cmb.Rows(0).Item("packsize"))
+                                packsize.Text = Val(mtable.Rows(0).Item("packsize"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("wtpunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("wtpunit")) Then
                             Else
-                                wtpunit.Text = Val(cmb.Rows(0).Item("wtpunit"))
+                                wtpunit.Text = Val(mtable.Rows(0).Item("wtpunit"))
                             End If
                             Dim mstaxpct As Double = 0
                             Dim mcutprice As Double = 0
@@ -274,20 +274,20 @@ Partial Public Class POUpdtPUR
                     mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) "
                     mQuery = mQuery & "and (a.inactive is null or a.inactive<=0) "
                     mQuery = mQuery & "and a.itemcode=" & Val(DataGridView1.CurrentRow.Cells("itemcode").Value) & " "
-                    Dim cmb As DataTable
-                    cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                    Dim mtable As DataTable
+                    mtable = getdata(dsnCompType, dsnCompStr, mQuery)
                     txtMessage.Text = " "
                     DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
                     DataGridView1.CurrentRow.Cells("refitemcode").Value = ""
 
-                    If cmb.Rows.Count <= 0 Then
+                    If mtable.Rows.Count <= 0 Then
                         If Val(DataGridView1.CurrentRow.Cells("itemcode").Value) > 0 Then
                             txtMessage.Text = "Invalid Code, please enter a valid one!"
                             .CurrentCell.Selected = True
                             Beep()
                         End If
                     Else
-                        If IsDBNull(cmb.Rows(0).Item("itemcode")) Then
+                        If IsDBNull(mtable.Rows(0).Item("itemcode")) Then
                             If Val(DataGridView1.CurrentRow.Cells("itemcode").Value) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                                 txtMessage.Text = "Invalid Code, please enter a valid one!"
                                 .CurrentCell.Selected = True
@@ -295,27 +295,27 @@ Partial Public Class POUpdtPUR
                             End If
                         Else
                             DataGridView1.CurrentRow.Cells("refitemcode").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("refitemcode")) Then
+                            If IsDBNull(mtable.Rows(0).Item("refitemcode")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("refitemcode").Value = Trim(cmb.Rows(0).Item("refitemcode"))
+                                DataGridView1.CurrentRow.Cells("refitemcode").Value = Trim(mtable.Rows(0).Item("refitemcode"))
                             End If
                             DataGridView1.CurrentRow.Cells("itemdesc").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemdesc")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemdesc")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(cmb.Rows(0).Item("itemdesc"))
+                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(mtable.Rows(0).Item("itemdesc"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("pkngunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("pkngunit")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(cmb.Rows(0).Item("pkngunit"))
-                                pkngunit.Text = Trim(cmb.Rows(0).Item("pkngunit"))
+                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(mtable.Rows(0).Item("pkngunit"))
+                                pkngunit.Text = Trim(mtable.Rows(0).Item("pkngunit"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("packsize")) Then
+                            If IsDBNull(mtable.Rows(0).Item("packsize")) Then
                             Else
-                                packsize.Text = Val(cmb.Rows(0).Item("packsize"))
+                                packsize.Text = Val(mtable.Rows(0).Item("packsize"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("wtpunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("wtpunit")) Then
                             Else
-                                wtpunit.Text = Val(cmb.Rows(0).Item("wtpunit"))
+                                wtpunit.Text = Val(mtable.Rows(0).Item("wtpunit"))
                             End If
                             Dim mstaxpct As Double = 0
                             Dim mcutprice As Double = 0
@@ -371,15 +371,15 @@ Partial Public Class POUpdtPUR
                     ' string. This lookup matches on text, while item codes are matched as
                     ' numbers.
                     mQuery = mQuery & "and a.refitemcode='" & Replace(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value), "'", "''") & "' "
-                    Dim cmb As DataTable
-                    cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                    Dim mtable As DataTable
+                    mtable = getdata(dsnCompType, dsnCompStr, mQuery)
                     txtMessage.Text = " "
                     DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
                     ' Item code is cleared first. If nothing matches it stays blank, and the price
                     ' lookup below then runs with item code 0.
                     DataGridView1.CurrentRow.Cells("itemcode").Value = ""
 
-                    If cmb.Rows.Count <= 0 Then
+                    If mtable.Rows.Count <= 0 Then
                         ' A blank reference code gives no message.
                         If Len(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value)) > 0 Then
                             txtMessage.Text = "Invalid Code, please enter a valid one!"
@@ -387,7 +387,7 @@ Partial Public Class POUpdtPUR
                             Beep()
                         End If
                     Else
-                        If IsDBNull(cmb.Rows(0).Item("refitemcode")) Then
+                        If IsDBNull(mtable.Rows(0).Item("refitemcode")) Then
                             If Len(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value)) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                                 txtMessage.Text = "Invalid Code, please enter a valid one!"
                                 .CurrentCell.Selected = True
@@ -396,27 +396,27 @@ Partial Public Class POUpdtPUR
                         Else
 
                             DataGridView1.CurrentRow.Cells("itemcode").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemcode")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemcode")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemcode").Value = Trim(cmb.Rows(0).Item("itemcode"))
+                                DataGridView1.CurrentRow.Cells("itemcode").Value = Trim(mtable.Rows(0).Item("itemcode"))
                             End If
                             DataGridView1.CurrentRow.Cells("itemdesc").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemdesc")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemdesc")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(cmb.Rows(0).Item("itemdesc"))
+                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(mtable.Rows(0).Item("itemdesc"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("pkngunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("pkngunit")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(cmb.Rows(0).Item("pkngunit"))
-                                pkngunit.Text = Trim(cmb.Rows(0).Item("pkngunit"))
+                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(mtable.Rows(0).Item("pkngunit"))
+                                pkngunit.Text = Trim(mtable.Rows(0).Item("pkngunit"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("packsize")) Then
+                            If IsDBNull(mtable.Rows(0).Item("packsize")) Then
                             Else
-                                packsize.Text = Val(cmb.Rows(0).Item("packsize"))
+                                packsize.Text = Val(mtable.Rows(0).Item("packsize"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("wtpunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("wtpunit")) Then
                             Else
-                                wtpunit.Text = Val(cmb.Rows(0).Item("wtpunit"))
+                                wtpunit.Text = Val(mtable.Rows(0).Item("wtpunit"))
                             End If
                             Dim mstaxpct As Double = 0
                             Dim mcutprice As Double = 0
@@ -473,14 +473,14 @@ Partial Public Class POUpdtPUR
                     mQuery = mQuery & "where (a.iscancel is null or a.iscancel<=0) "
                     mQuery = mQuery & "and (a.inactive is null or a.inactive<=0) "
                     mQuery = mQuery & "and a.refitemcode='" & Replace(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value), "'", "''") & "' "
-                    Dim cmb As DataTable
-                    cmb = getdata(dsnCompType, dsnCompStr, mQuery)
+                    Dim mtable As DataTable
+                    mtable = getdata(dsnCompType, dsnCompStr, mQuery)
 
                     txtMessage.Text = " "
                     DataGridView1.CurrentRow.Cells("itemdesc").Value = " "
                     DataGridView1.CurrentRow.Cells("itemcode").Value = ""
 
-                    If cmb.Rows.Count <= 0 Then
+                    If mtable.Rows.Count <= 0 Then
                         If Len(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value)) > 0 Then
                             txtMessage.Text = "Invalid Code, please enter a valid one!"
                             .CurrentCell.Selected = True
@@ -488,7 +488,7 @@ Partial Public Class POUpdtPUR
                         End If
                     Else
 
-                        If IsDBNull(cmb.Rows(0).Item("refitemcode")) Then
+                        If IsDBNull(mtable.Rows(0).Item("refitemcode")) Then
                             If Len(Trim(DataGridView1.CurrentRow.Cells("refitemcode").Value)) > 0 And Not M_RowIndex = .Rows.Count - 1 Then
                                 txtMessage.Text = "Invalid Code, please enter a valid one!"
                                 .CurrentCell.Selected = True
@@ -497,28 +497,28 @@ Partial Public Class POUpdtPUR
                         Else
 
                             DataGridView1.CurrentRow.Cells("itemcode").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemcode")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemcode")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemcode").Value = Trim(cmb.Rows(0).Item("itemcode"))
+                                DataGridView1.CurrentRow.Cells("itemcode").Value = Trim(mtable.Rows(0).Item("itemcode"))
                             End If
 
                             DataGridView1.CurrentRow.Cells("itemdesc").Value = ""
-                            If IsDBNull(cmb.Rows(0).Item("itemdesc")) Then
+                            If IsDBNull(mtable.Rows(0).Item("itemdesc")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(cmb.Rows(0).Item("itemdesc"))
+                                DataGridView1.CurrentRow.Cells("itemdesc").Value = Trim(mtable.Rows(0).Item("itemdesc"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("pkngunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("pkngunit")) Then
                             Else
-                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(cmb.Rows(0).Item("pkngunit"))
-                                pkngunit.Text = Trim(cmb.Rows(0).Item("pkngunit"))
+                                DataGridView1.CurrentRow.Cells("pkngunit").Value = Trim(mtable.Rows(0).Item("pkngunit"))
+                                pkngunit.Text = Trim(mtable.Rows(0).Item("pkngunit"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("packsize")) Then
+                            If IsDBNull(mtable.Rows(0).Item("packsize")) Then
                             Else
-                                packsize.Text = Val(cmb.Rows(0).Item("packsize"))
+                                packsize.Text = Val(mtable.Rows(0).Item("packsize"))
                             End If
-                            If IsDBNull(cmb.Rows(0).Item("wtpunit")) Then
+                            If IsDBNull(mtable.Rows(0).Item("wtpunit")) Then
                             Else
-                                wtpunit.Text = Val(cmb.Rows(0).Item("wtpunit"))
+                                wtpunit.Text = Val(mtable.Rows(0).Item("wtpunit"))
                             End If
                             Dim mstaxpct As Double = 0
                             Dim mcutprice As Double = 0

@@ -8,11 +8,11 @@ Imports System.Net.Mail
 Partial Public Class POUpdtPUR
     Inherits System.Windows.Forms.Form
 
-    Private Sub pickQuote_Click(sender As System.Object, e As System.EventArgs) Handles pickPONO.Click
+    Private Sub pickPONO_Click(sender As System.Object, e As System.EventArgs) Handles pickPONO.Click
         If AddMode >= 1 Then        ' Add Or Edit Mode
             Dim sDocNo As String, sRefDocType As String, tempTable As DataTable, qrTable As DataTable
             Dim iLocaCode As Integer, sLocaDesc As String
-            Dim sRow() As String, editvalue As Integer, Res As Object
+            Dim sRow() As String, irec As Integer, Res As Object
 
             sDocNo = "" : sRefDocType = ""
             ' PUR and IMP both pick from purchase orders; every other voucher type picks from
@@ -108,27 +108,27 @@ Partial Public Class POUpdtPUR
                 ' A row with no item code is skipped, but the line number still counts source
                 ' rows, so source rows 0, 1 and 2 with row 1 lacking an item give line numbers 1
                 ' and 3.
-                For editvalue = 0 To tempTable.Rows.Count - 1
-                    If IsDBNull(tempTable.Rows(editvalue).Item("itemcode")) = False Then
+                For irec = 0 To tempTable.Rows.Count - 1
+                    If IsDBNull(tempTable.Rows(irec).Item("itemcode")) = False Then
                         ' Rows.Add fills cells in column order, so this array's order must match
                         ' the columns laid out by SetupGridView1. Missing numbers become 0 and
                         ' missing text a single space.
-                        sRow = {editvalue + 1, iLocaCode, "", sLocaDesc, IIf(IsDBNull(tempTable.Rows(editvalue).Item("itemcode")) = True, " ", tempTable.Rows(editvalue).Item("itemcode")), "", _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("refitemcode")) = True, " ", tempTable.Rows(editvalue).Item("refitemcode")), "", IIf(IsDBNull(tempTable.Rows(editvalue).Item("itemdesc")) = True, " ", tempTable.Rows(editvalue).Item("itemdesc")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("pkngunit")) = True, " ", tempTable.Rows(editvalue).Item("pkngunit")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("qty")) = True, 0, tempTable.Rows(editvalue).Item("qty")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("qtyc")) = True, 0, tempTable.Rows(editvalue).Item("qtyc")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("qtyp")) = True, 0, tempTable.Rows(editvalue).Item("qtyp")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("rate")) = True, 0, tempTable.Rows(editvalue).Item("rate")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("amount")) = True, 0, tempTable.Rows(editvalue).Item("amount")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("discpct")) = True, 0, tempTable.Rows(editvalue).Item("discpct")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("discamnt")) = True, 0, tempTable.Rows(editvalue).Item("discamnt")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("staxpct")) = True, 0, tempTable.Rows(editvalue).Item("staxpct")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("staxamnt")) = True, 0, tempTable.Rows(editvalue).Item("staxamnt")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("netamnt")) = True, 0, tempTable.Rows(editvalue).Item("netamnt")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("invdiscp")) = True, 0, tempTable.Rows(editvalue).Item("invdiscp")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("invdisca")) = True, 0, tempTable.Rows(editvalue).Item("invdisca")), _
-                                IIf(IsDBNull(tempTable.Rows(editvalue).Item("batchid")) = True, "", tempTable.Rows(editvalue).Item("batchid"))}
+                        sRow = {irec + 1, iLocaCode, "", sLocaDesc, IIf(IsDBNull(tempTable.Rows(irec).Item("itemcode")) = True, " ", tempTable.Rows(irec).Item("itemcode")), "", _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("refitemcode")) = True, " ", tempTable.Rows(irec).Item("refitemcode")), "", IIf(IsDBNull(tempTable.Rows(irec).Item("itemdesc")) = True, " ", tempTable.Rows(irec).Item("itemdesc")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("pkngunit")) = True, " ", tempTable.Rows(irec).Item("pkngunit")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("qty")) = True, 0, tempTable.Rows(irec).Item("qty")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("qtyc")) = True, 0, tempTable.Rows(irec).Item("qtyc")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("qtyp")) = True, 0, tempTable.Rows(irec).Item("qtyp")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("rate")) = True, 0, tempTable.Rows(irec).Item("rate")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("amount")) = True, 0, tempTable.Rows(irec).Item("amount")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("discpct")) = True, 0, tempTable.Rows(irec).Item("discpct")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("discamnt")) = True, 0, tempTable.Rows(irec).Item("discamnt")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("staxpct")) = True, 0, tempTable.Rows(irec).Item("staxpct")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("staxamnt")) = True, 0, tempTable.Rows(irec).Item("staxamnt")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("netamnt")) = True, 0, tempTable.Rows(irec).Item("netamnt")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("invdiscp")) = True, 0, tempTable.Rows(irec).Item("invdiscp")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("invdisca")) = True, 0, tempTable.Rows(irec).Item("invdisca")), _
+                                IIf(IsDBNull(tempTable.Rows(irec).Item("batchid")) = True, "", tempTable.Rows(irec).Item("batchid"))}
                         DataGridView1.Rows.Add(sRow)
                     End If
                 Next

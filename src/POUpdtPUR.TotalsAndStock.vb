@@ -255,7 +255,7 @@ Partial Public Class POUpdtPUR
         RefrTotal()
     End Sub
 
-    Private Sub cmdPrintSLS_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
+    Private Sub cmdPrint_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
         TabControl1.SelectedTab = TabPage1
 
         Me.Cursor = Cursors.AppStarting
