@@ -43,9 +43,7 @@ Partial Public Class POUpdtPUR
         ' A nonzero sReportLimitDays limits stepping to recent vouchers. For example, 30 allows
         ' only vouchers dated on or after today minus 30 days. Zero removes the limit.
         If sReportLimitDays <> 0 Then
-            Dim mdt As Date = Now
-            Dim mdt1 As Date = mdt.AddDays(-sReportLimitDays)
-            mQuery = mQuery & "and vochdate>='" & Format(mdt1, sDtQuery) & "' "
+            mQuery = mQuery & "and vochdate>='" & Format(Now.AddDays(-sReportLimitDays), sDtQuery) & "' "
         End If
         mtable = getdata(dsnCompType, dsnCompStr, mQuery)
         If mtable.Rows.Count <= 0 Then
@@ -69,9 +67,7 @@ Partial Public Class POUpdtPUR
         mQuery = "select min(vochno) as vochno From glmast" & sYearTag & " Where vochtype='" & SqlQuote(vochtype.Text) & "' and "
         mQuery = mQuery & "vochno>'" & SqlQuote(vochno.Text) & "' and brancode=" & Val(brancode.Text) & " "
         If sReportLimitDays <> 0 Then
-            Dim mdt As Date = Now
-            Dim mdt1 As Date = mdt.AddDays(-sReportLimitDays)
-            mQuery = mQuery & "and vochdate>='" & Format(mdt1, sDtQuery) & "' "
+            mQuery = mQuery & "and vochdate>='" & Format(Now.AddDays(-sReportLimitDays), sDtQuery) & "' "
         End If
         mtable = getdata(dsnCompType, dsnCompStr, mQuery)
         If mtable.Rows.Count <= 0 Then
@@ -153,7 +149,7 @@ Partial Public Class POUpdtPUR
         With DataGridView1
             ' The first cell gets the next line number. For example, with 3 rows present the new
             ' row gets 4.
-            .Rows.Add(New Object() {Val(CStr(.Rows.Count)) + 1})
+            .Rows.Add(New Object() {.Rows.Count + 1})
             ' New lines start with the default location code and description.
             .Rows(DataGridView1.Rows.Count - 1).Cells("locacode").Value = mlocacode_defa
             .Rows(DataGridView1.Rows.Count - 1).Cells("locadesc").Value = mlocadesc_defa

@@ -578,7 +578,6 @@ Partial Public Class POUpdtPUR
                     ' packsize and wtpunit come from the form fields last filled by an item
                     ' lookup, not from this row's item.
                     mPackUnit = Trim(DataGridView1.CurrentRow.Cells("pkngunit").Value)
-                    mAnyQty = 0
                     mAnyQty = Val(DataGridView1.CurrentRow.Cells("QTY").Value)
 
 
@@ -655,9 +654,6 @@ Partial Public Class POUpdtPUR
                 mPackSize = Val(packsize.Text)
                 mWtPUnit = Val(wtpunit.Text)
                 Dim mWeght As Decimal = 0
-                Dim mAccum As Decimal = 0
-                Dim mTotalc As Decimal = 0
-                Dim mTotalp As Decimal = 0
                 mWeght = calcDiv(mWtPUnit, mPackSize)
                 ' Rebuild qty from packs and remainder, the reverse of the QTY branch. SQM
                 ' example: qtyc 17, qtyp 4, wtpunit 1.44, packsize 10 gives 17 * 1.44 + 4 * 0.144
@@ -701,9 +697,6 @@ Partial Public Class POUpdtPUR
                 mPackSize = Val(packsize.Text)
                 mWtPUnit = Val(wtpunit.Text)
                 Dim mWeght As Decimal = 0
-                Dim mAccum As Decimal = 0
-                Dim mTotalc As Decimal = 0
-                Dim mTotalp As Decimal = 0
                 mWeght = calcDiv(mWtPUnit, mPackSize)
                 Select Case UCase(mPackUnit)
                     Case "SQM"

@@ -9,7 +9,6 @@ Partial Public Class POUpdtPUR
     ''' because reading a column name the table lacks throws.
     ''' </summary>
     Private Function ConvertToHtmlFile_with_Images() As String
-        Dim result As String = ""
         Dim buff As New System.Text.StringBuilder()
         buff.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
         buff.Append("<head>")
@@ -97,13 +96,6 @@ Partial Public Class POUpdtPUR
         ' colspan, so that its figures stay under the matching headers.
         buff.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
         buff.Append("style='border: solid 1px Silver; font-size: x-small;'>")
-
-        Dim sGroup As String = ""
-        sGroup = "TRANNO,ITEMCODE,ITEMDESC,ITEMBRAND"
-        sGroup = UCase(sGroup)
-        Dim sSortBy As String = ""
-        sSortBy = "TRANNO"
-        sSortBy = UCase(sSortBy)
 
         buff.Append("<tr align='center' valign='top'>")
 
@@ -461,9 +453,7 @@ Partial Public Class POUpdtPUR
         buff.Append("<br />")
         buff.Append("</body>")
         buff.Append("</html>")
-        result = buff.ToString()
-
-        Return result
+        Return buff.ToString()
 
     End Function
 

@@ -9,8 +9,6 @@ Partial Public Class POUpdtPUR
     ''' </summary>
     Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
         Dim rsTrav As DataTable
-        Dim mVocDate As String
-        Dim mvalid As Boolean
         Dim mchar, mCode As String
         Dim mrow As Integer
 
@@ -58,19 +56,12 @@ Partial Public Class POUpdtPUR
             Exit Sub
         End If
 
-        If misErrors > 0 Then
-            vochdate.Focus()
-            Exit Sub
-        End If
-
         txtMessage.Text = ""
         misErrors = 0
         mErrMessage = ""
-        mVocDate = Format(vochdate.Value, "yyyyMMdd")
 
         ' A false period check stops the save before anything is written.
-        mvalid = ChckPerd(vochdate.Value)
-        If Not mvalid Then
+        If Not ChckPerd(vochdate.Value) Then
             MsgBox("Invalid Date", , "WARNING")
             misErrors = misErrors + 1
         End If
@@ -85,7 +76,7 @@ Partial Public Class POUpdtPUR
         ' A voucher number is assigned only when the field is blank or shows "**NEW**". This must
         ' happen before the key below is built from vochno.
         If Len(Trim(vochno.Text)) <= 0 Or vochno.Text = "**NEW**" Then
-            vochno.Text = ChckGLVno(CObj(vochdate.Value), vochtype.Text, brancode.Text)
+            vochno.Text = ChckGLVno(vochdate.Value, vochtype.Text, brancode.Text)
         End If
 
 
@@ -115,7 +106,7 @@ Partial Public Class POUpdtPUR
 
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "Update glmast" & sYearTag & " Set "
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString() & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
             mQuery = mQuery & "squoteno='',"
             ' Free-text fields have apostrophes removed entirely, while codes and the voucher key
             ' have them doubled.
@@ -221,7 +212,7 @@ Partial Public Class POUpdtPUR
                 mchar = mchar & "trantype,iscancel) "
                 mchar = mchar & "Values(" & Val(brancode.Text) & ",'" & Replace(vochtype.Text, "'", "''") & "','" & Replace(vochno.Text, "'", "''") & "',"
                 mchar = mchar & "" & mtranno & ","
-                mchar = mchar & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString() & "',"
+                mchar = mchar & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
 
                 ' A missing location is saved as location 1.
                 If IsDBNull(DataGridView1.Rows(mrow).Cells("locacode").Value) Then
@@ -398,7 +389,7 @@ Partial Public Class POUpdtPUR
         Else
             ' The voucher date is kept for the next entry before the form is cleared and reloaded.
             mCurrDate = vochdate.Value
-            AddMode = Nothing
+            AddMode = VariantType.Empty
             CurRec = VariantType.Null
             RefrForm()
             ActiForm()

@@ -34,21 +34,18 @@ Partial Public Class POUpdtPUR
 
         ' This net uses the old invdisca. It is computed again at 78 once a percentage has set the
         ' amount.
-        tnetamnt.Text = CStr(Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text))
+        tnetamnt.Text = Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text)
 
         ' A nonzero percentage overrides any typed invdisca. The amount is recomputed from the
         ' lines' net before tax.
         If Val(invdiscp.Text) <> 0 Then
             Dim mtamount As Double = Val(tamount.Text) - Val(tdiscamnt.Text)
-            Dim minvdisca As Double
-            minvdisca = 0
             ' For example, amount 1000, line discounts 100 and invdiscp 5 give Round(900 * 0.05,
             ' 0) = 45.
-            minvdisca = Math.Round(mtamount * calcDiv(Val(invdiscp.Text), 100), 0)
-            invdisca.Text = minvdisca
+            invdisca.Text = Math.Round(mtamount * calcDiv(Val(invdiscp.Text), 100), 0)
         End If
 
-        tnetamnt.Text = CStr(Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text))
+        tnetamnt.Text = Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text)
 
         ' With no invoice discount at all, every row's share is zeroed, so stale shares do not
         ' survive.
@@ -66,11 +63,9 @@ Partial Public Class POUpdtPUR
                 For idgrid = 0 To DataGridView1.Rows.Count - 1
                     DataGridView1.Rows(idgrid).Cells("invdiscp").Value = xInvdisc
                     Dim mamnt As Double = Val(DataGridView1.Rows(idgrid).Cells("amount").Value) - Val(DataGridView1.Rows(idgrid).Cells("discamnt").Value)
-                    Dim xAmtDisc As Double = 0
                     ' Each row is rounded on its own, so the row invdisca values need not add up
                     ' to the header invdisca.
-                    xAmtDisc = Math.Round(mamnt * calcDiv(xInvdisc, 100), 0)
-                    DataGridView1.Rows(idgrid).Cells("invdisca").Value = xAmtDisc
+                    DataGridView1.Rows(idgrid).Cells("invdisca").Value = Math.Round(mamnt * calcDiv(xInvdisc, 100), 0)
                 Next idgrid
             Else
                 ' This branch runs when the percentage is nonzero but its rounded amount came out
@@ -79,16 +74,14 @@ Partial Public Class POUpdtPUR
 
                 For idgrid = 0 To DataGridView1.Rows.Count - 1
                     DataGridView1.Rows(idgrid).Cells("invdiscp").Value = xInvdisc
-                    Dim mamnt As Double = Val(DataGridView1.Rows(idgrid).Cells("amount").Value) - Val(DataGridView1.Rows(idgrid).Cells("discamnt").Value)
-                    Dim xAmtDisc As Double = 0
-                    DataGridView1.Rows(idgrid).Cells("invdisca").Value = xAmtDisc
+                    DataGridView1.Rows(idgrid).Cells("invdisca").Value = 0
                 Next idgrid
             End If
         End If
 
-        tnetamnt.Text = CStr(Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text))
+        tnetamnt.Text = Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text)
         ' The final net adds cartamnt to the net after tax and both discounts.
-        nnetamnt.Text = CStr(Val(tnetamnt.Text) + Val(cartamnt.Text))
+        nnetamnt.Text = Val(tnetamnt.Text) + Val(cartamnt.Text)
 
         On Error GoTo 0
     End Sub
@@ -120,7 +113,7 @@ Partial Public Class POUpdtPUR
         mQuery = mQuery + "and a.vochdate<='" & Format(vochdate.Value, sDtQuery) & "' "
         ' The voucher's own lines are left out, so editing a saved voucher does not count its
         ' quantities twice.
-        mQuery = mQuery + "and not(a.brancode=" & CStr(Val(brancode.Text)) & " and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' and a.vochno='" & Replace(vochno.Text, "'", "''") & "') "
+        mQuery = mQuery + "and not(a.brancode=" & Val(brancode.Text) & " and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' and a.vochno='" & Replace(vochno.Text, "'", "''") & "') "
         dtstock = getdata(dsnCompType, dsnCompStr, mQuery)
 
         ' The sum gives a single row. A null sum, for example when nothing matches, leaves the
@@ -135,14 +128,13 @@ Partial Public Class POUpdtPUR
     Private Sub ShowStock()
         Dim irec As Integer
 
-        irec = 0
         ' Same stock rule as GetStock, grouped per branch and store. The left join keeps stock
         ' whose store has no icloca row.
         mQuery = "select a.brancode,a.locacode,b.LocaDesc as StoreName,sum(isnull(a.qty,0)*isnull(a.drcrsign,0)) as Stock "
         mQuery += "from (ictran" & sYearTag & " a left join icloca b on b.brancode=a.brancode and b.locacode=a.locacode) "
-        mQuery += "where (a.iscancel is null or a.iscancel<=0) and a.stcktran=1 and a.itemcode=" & CStr(Val(itemcode.Text)) & " "
+        mQuery += "where (a.iscancel is null or a.iscancel<=0) and a.stcktran=1 and a.itemcode=" & Val(itemcode.Text) & " "
         mQuery += "and a.vochdate<='" & Format(vochdate.Value, sDtQuery) & "' "
-        mQuery = mQuery + "and not(a.brancode=" & CStr(Val(brancode.Text)) & " and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' and a.vochno='" & Replace(vochno.Text, "'", "''") & "') "
+        mQuery = mQuery + "and not(a.brancode=" & Val(brancode.Text) & " and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' and a.vochno='" & Replace(vochno.Text, "'", "''") & "') "
         mQuery = mQuery & "group by a.brancode,a.locacode,b.locadesc order by a.brancode,a.locacode "
 
         Dim dtStoreDet As DataTable = getdata(dsnCompType, dsnCompStr, mQuery)
@@ -171,7 +163,7 @@ Partial Public Class POUpdtPUR
         mQuery = mQuery + "from icitems" + sYearTag + " a "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) "
         mQuery = mQuery + "and (a.inactive is null or a.inactive<=0) "
-        mQuery = mQuery + "and a.itemcode=" & CStr(Val(itemcode.Text)) & " "
+        mQuery = mQuery + "and a.itemcode=" & Val(itemcode.Text) & " "
 
         dtItem = getdata(dsnCompType, dsnCompStr, mQuery)
 
@@ -280,7 +272,7 @@ Partial Public Class POUpdtPUR
         sQuery = sQuery + "left join glaccts" & sYearTag & " e on e.brancode=a.brancode and e.acctcode=a.spercode) "
         sQuery = sQuery + "left join icitembrands g on g.brandcode=d.brandcode) "
         sQuery = sQuery + "left join icloca h on h.brancode=b.brancode and h.locacode=b.locacode) "
-        sQuery = sQuery + "where a.brancode=" & CStr(Val(brancode.Text)) & " "
+        sQuery = sQuery + "where a.brancode=" & Val(brancode.Text) & " "
         sQuery = sQuery + "and a.vochtype='" & Replace(vochtype.Text, "'", "''") & "' "
         sQuery = sQuery + "and a.vochno='" & Replace(vochno.Text, "'", "''") & "' "
         sQuery = sQuery + "order by b.tranno"
@@ -298,13 +290,8 @@ Partial Public Class POUpdtPUR
 
         Me.Cursor = Cursors.Default
 
-        Me.Cursor = Cursors.Default
-
         Dim mHTML As String
-        mHTML = ""
         mHTML = ConvertToHtmlFile_with_Images()
-
-        Me.Cursor = Cursors.Default
 
         With New ShowHTMLRpt
             .WebBrowser1.DocumentText = mHTML

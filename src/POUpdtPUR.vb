@@ -125,7 +125,6 @@ Partial Public Class POUpdtPUR
             Me.address.Text = ""
             Me.telno.Text = ""
             Me.tamount.Text = 0
-            Me.tamount.Text = 0
             Me.tdiscamnt.Text = 0
             Me.nnetamnt.Text = 0
             Me.cartcode.Text = ""
@@ -139,7 +138,7 @@ Partial Public Class POUpdtPUR
             If CurRec <= 0 Then
                 If AddMode = VariantType.Null Then
                     Me.vochno.Text = "**NEW**"
-                    Me.vochdate.Value = Format(mCurrDate, sDTDefaultFMT).ToString
+                    Me.vochdate.Value = Format(mCurrDate, sDTDefaultFMT)
                 End If
             Else
                 If Len(Trim(vochno.Text)) <> 0 Then
@@ -148,7 +147,7 @@ Partial Public Class POUpdtPUR
                     If mRefr.Rows.Count >= 1 Then
                         Me.isCancel.Visible = IIf(IsDBNull((mRefr.Rows(0).Item("iscancel"))), False, IIf(mRefr.Rows(0).Item("iscancel") <= 0, False, True))
                         Me.vochno.Text = IIf(IsDBNull(mRefr.Rows(0).Item("vochno")), "", mRefr.Rows(0).Item("vochno"))
-                        Me.vochdate.Value = Format(mRefr.Rows(0).Item("vochdate"), sDTDefaultFMT).ToString
+                        Me.vochdate.Value = Format(mRefr.Rows(0).Item("vochdate"), sDTDefaultFMT)
                         If vochtype.Text = "PUR" Or vochtype.Text = "IMP" Then
                             Me.porno.Text = IIf(IsDBNull(mRefr.Rows(0).Item("porno")), "", mRefr.Rows(0).Item("porno"))
                         Else
