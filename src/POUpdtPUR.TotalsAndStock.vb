@@ -32,7 +32,7 @@ Partial Public Class POUpdtPUR
             tstaxamnt.Text = Val(tstaxamnt.Text) + Val(DataGridView1.Rows(irec).Cells("staxamnt").Value)
         Next irec
 
-        ' This net uses the old invdisca. It is computed again at 78 once a percentage has set the
+        ' This net uses the old invdisca. It is computed again below once a percentage has set the
         ' amount.
         tnetamnt.Text = Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text) - Val(invdisca.Text)
 
